@@ -1,0 +1,243 @@
+/*
+ * Holds one telemetry record (time, position and optional sensor series) and turns it into
+ * spreadsheet cells, along with a few small data holders, a month calendar drawn without visual
+ * styles, and the program entry point. A Log's Extra arrays drive its columns: each non-null array
+ * adds one column per element, named with its prefix and a 1-based index. ToExcelHeader and ToDict
+ * use only the record's own series. ToLogsDict and ToExcelRow instead start from the shared key
+ * set in FormLog.LogsDict and fill in the shared job name, so every exported row has a cell for
+ * each shared column.
+ */
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
+using System.Windows.Forms.DataVisualization.Charting;
+using FluentFTP;
+using Newtonsoft.Json;
+using LogViewer.Properties;
+using OfficeOpenXml;
+using XanderUI;
+using Newtonsoft.Json.Linq;
+
+namespace LogViewer
+{
+    public class Log
+    {
+        public DateTime timestamp;
+        public double lat, lon;
+        /// <summary>
+        /// Must be non-null before any conversion method runs, since each reads its arrays without
+        /// a check; a null array just adds no columns.
+        /// </summary>
+        public Extra extra;
+
+        /// <summary>
+        /// Returns the ToLogsDict values in that dictionary's enumeration order, so a row lines up
+        /// with a header only if the header lists the same keys in that order.
+        /// </summary>
+        public object[] ToExcelRow()
+        {
+            List<string> valori = new List<string>();
+
+            foreach (string valore in ToLogsDict().Values)
+            {
+                valori.Add(valore);
+            }
+
+            object[] row = valori.ToArray();
+            return row;
+        }
+
+        /// <summary>
+        /// Example: press of length 2, temps null and volt of length 1 give lavoro, timestamp, lat,
+        /// lon, press1, press2 and volt1.
+        /// </summary>
+        public string[] ToExcelHeader()
+        {
+            List<string> header = new List<string>();
+            header.Add("lavoro");
+            header.Add("timestamp");
+            header.Add("lat");
+            header.Add("lon");
+
+            // An empty array passes the null check but adds no column, because the loop runs from
+            // 1 to Length.
+            if (extra.press != null) for (int i = 1; i <= extra.press.Length; i++) header.Add("press" + i);
+            if (extra.temps != null) for (int i = 1; i <= extra.temps.Length; i++) header.Add("temps" + i);
+            if (extra.volt != null) for (int i = 1; i <= extra.volt.Length; i++) header.Add("volt" + i);
+            if (extra.inclin != null) for (int i = 1; i <= extra.inclin.Length; i++) header.Add("inclin" + i);
+            if (extra.kili != null) for (int i = 1; i <= extra.kili.Length; i++) header.Add("kili" + i);
+            if (extra.gasolio != null) for (int i = 1; i <= extra.gasolio.Length; i++) header.Add("gasolio" + i);
+            if (extra.ultras != null) for (int i = 1; i <= extra.ultras.Length; i++) header.Add("ultras" + i);
+            if (extra.pross != null) for (int i = 1; i <= extra.pross.Length; i++) header.Add("pross" + i);
+            if (extra.balle != null) for (int i = 1; i <= extra.balle.Length; i++) header.Add("balle" + i);
+            if (extra.piante != null) for (int i = 1; i <= extra.piante.Length; i++) header.Add("piante" + i);
+            if (extra.litri != null) for (int i = 1; i <= extra.litri.Length; i++) header.Add("litri" + i);
+
+            string[] headerRow = header.ToArray();
+
+            return headerRow;
+        }
+
+        /// <summary>
+        /// Gives the same keys as ToExcelHeader, with values from this record only; "lavoro" is
+        /// always left empty here.
+        /// </summary>
+        public Dictionary<string, string> ToDict()
+        {
+            Dictionary<string, string> dict = new Dictionary<string, string>();
+
+            dict.Add("lavoro", "");
+            // ToString uses the current culture, so under an Italian culture a latitude of 45.5
+            // becomes "45,5" and the date order follows that culture too.
+            dict.Add("timestamp", this.timestamp.ToString());
+            dict.Add("lat", this.lat.ToString());
+            dict.Add("lon", this.lon.ToString());
+
+            // Add would throw on a duplicate key, but the distinct prefixes and indices keep every
+            // key unique.
+            if (extra.press != null) for (int i = 1; i <= extra.press.Length; i++) dict.Add("press" + i, extra.press[i - 1].ToString());
+            if (extra.temps != null) for (int i = 1; i <= extra.temps.Length; i++) dict.Add("temps" + i, extra.temps[i - 1].ToString());
+            if (extra.volt != null) for (int i = 1; i <= extra.volt.Length; i++) dict.Add("volt" + i, extra.volt[i - 1].ToString());
+            if (extra.inclin != null) for (int i = 1; i <= extra.inclin.Length; i++) dict.Add("inclin" + i, extra.inclin[i - 1].ToString());
+            if (extra.kili != null) for (int i = 1; i <= extra.kili.Length; i++) dict.Add("kili" + i, extra.kili[i - 1].ToString());
+            if (extra.gasolio != null) for (int i = 1; i <= extra.gasolio.Length; i++) dict.Add("gasolio" + i, extra.gasolio[i - 1].ToString());
+            if (extra.ultras != null) for (int i = 1; i <= extra.ultras.Length; i++) dict.Add("ultras" + i, extra.ultras[i - 1].ToString());
+            if (extra.pross != null) for (int i = 1; i <= extra.pross.Length; i++) dict.Add("pross" + i, extra.pross[i - 1].ToString());
+            if (extra.balle != null) for (int i = 1; i <= extra.balle.Length; i++) dict.Add("balle" + i, extra.balle[i - 1].ToString());
+            if (extra.piante != null) for (int i = 1; i <= extra.piante.Length; i++) dict.Add("piante" + i, extra.piante[i - 1].ToString());
+            if (extra.litri != null) for (int i = 1; i <= extra.litri.Length; i++) dict.Add("litri" + i, extra.litri[i - 1].ToString());
+
+            return dict;
+        }
+
+        /// <summary>
+        /// Every shared key starts as an empty string, so a record missing a series still yields a
+        /// blank cell in that column instead of dropping it.
+        /// </summary>
+        public Dictionary<string, string> ToLogsDict()
+        {
+            Dictionary<string, string> dict = FormLog.LogsDict.ToDictionary(entry => entry.Key, entry => "");
+
+            // Reads the static job name from FormLog, so every record converted at the same moment
+            // gets the same value.
+            dict["lavoro"] = FormLog.nomeLavoro;
+            dict["timestamp"] = this.timestamp.ToString();
+            dict["lat"] = this.lat.ToString();
+            dict["lon"] = this.lon.ToString();
+
+            // The indexer overwrites a key from LogsDict and adds any key missing from it instead
+            // of throwing, so a longer series than LogsDict knows lengthens the row.
+            if (extra.press != null) for (int i = 1; i <= extra.press.Length; i++) dict["press" + i] = extra.press[i - 1].ToString();
+            if (extra.temps != null) for (int i = 1; i <= extra.temps.Length; i++) dict["temps" + i] = extra.temps[i - 1].ToString();
+            if (extra.volt != null) for (int i = 1; i <= extra.volt.Length; i++) dict["volt" + i] = extra.volt[i - 1].ToString();
+            if (extra.inclin != null) for (int i = 1; i <= extra.inclin.Length; i++) dict["inclin" + i] = extra.inclin[i - 1].ToString();
+            if (extra.kili != null) for (int i = 1; i <= extra.kili.Length; i++) dict["kili" + i] = extra.kili[i - 1].ToString();
+            if (extra.gasolio != null) for (int i = 1; i <= extra.gasolio.Length; i++) dict["gasolio" + i] = extra.gasolio[i - 1].ToString();
+            if (extra.ultras != null) for (int i = 1; i <= extra.ultras.Length; i++) dict["ultras" + i] = extra.ultras[i - 1].ToString();
+            if (extra.pross != null) for (int i = 1; i <= extra.pross.Length; i++) dict["pross" + i] = extra.pross[i - 1].ToString();
+            if (extra.balle != null) for (int i = 1; i <= extra.balle.Length; i++) dict["balle" + i] = extra.balle[i - 1].ToString();
+            if (extra.piante != null) for (int i = 1; i <= extra.piante.Length; i++) dict["piante" + i] = extra.piante[i - 1].ToString();
+            if (extra.litri != null) for (int i = 1; i <= extra.litri.Length; i++) dict["litri" + i] = extra.litri[i - 1].ToString();
+
+
+            return dict;
+        }
+    }
+
+    public class Position
+    {
+        public double lat;
+        public double lon;
+    }
+
+    public class Extra
+    {
+        public double[] press;
+        public double[] temps;
+        public double[] volt;
+        public double[] inclin;
+        public double[] kili;
+        public double[] gasolio;
+        public double[] ultras;
+        public double[] pross;
+        public double[] balle;
+        public double[] piante;
+        public double[] litri;
+    }
+
+    public class Info
+    {
+        public string ID;
+        public string codUtente;
+        public string password;
+        public string nomeMacchina;
+        public string utente;
+        public string ipLoc;
+        public string ipBox;
+        public string ipBox2;
+        public int timeout;
+    }
+    public class DayWorks
+    {
+        /// <summary>
+        /// Stores the caller's list reference, not a copy, so later changes to that list are seen
+        /// through works.
+        /// </summary>
+        public DayWorks(string day, List<string> works)
+        {
+            this.day = day;
+            this.works = works;
+        }
+
+        public string day;
+        public List<string> works;
+    }
+
+    public class MyMonthCalendar : MonthCalendar
+    {
+        [System.Runtime.InteropServices.DllImport("uxtheme.dll", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Unicode)]
+        private static extern int SetWindowTheme(IntPtr hwnd,
+            string pszSubAppName,
+            string pszSubIdList);
+
+        /// <summary>
+        /// Passing empty strings to SetWindowTheme turns off visual-style theming for this control,
+        /// so the calendar draws in the classic style. It runs once the handle exists and before
+        /// the base handler.
+        /// </summary>
+        protected override void OnHandleCreated(EventArgs e)
+        {
+            SetWindowTheme(this.Handle, string.Empty, string.Empty);
+            base.OnHandleCreated(e);
+        }
+    }
+
+    static class Program
+    {
+        /// <summary>
+        /// The main entry point for the application.
+        /// </summary>
+        [STAThread]
+        static void Main(string[] args)
+        {
+            // Exactly one argument, the log file path, is accepted; any other count shows the
+            // message and exits without opening a window.
+            if (args.Length != 1)
+            {
+                MessageBox.Show("Errore: numero di parametri non corretto");
+            }
+            else
+            {
+                string file = args[0];
+
+                Application.EnableVisualStyles();
+                // Must run before the first window is created; otherwise the framework throws
+                // InvalidOperationException.
+                Application.SetCompatibleTextRenderingDefault(false);
+                // An empty path ends the program silently, with no message and no form.
+                if (file != "") Application.Run(new FormLog(file));
+            }
+        }
+    }
+}

@@ -1,0 +1,43 @@
+Imports System.Collections.Generic
+Imports System.Linq
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' Test helper: answers the modal windows that a job opens, on the test's own thread. Each message
+' box is noted as "caption|text" and closed; any other form is handed once to onForm, after the
+' tick, so that a message box it opens is answered in turn.
+Public Class Modal
+    Implements IDisposable
+    Public ReadOnly Messages As New List(Of String)
+    Private ReadOnly timer As New Timer With {.Interval = 50}
+    Private ReadOnly onForm As Action(Of Form)
+    Private ReadOnly handed As New HashSet(Of Form)
+
+    Public Sub New(Optional onForm As Action(Of Form) = Nothing)
+        Me.onForm = onForm
+        AddHandler timer.Tick, AddressOf Tick
+        timer.Start()
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If Not f.Visible Then Continue For
+            If f.GetType().Name = "MessageBoxForm" Then
+                Messages.Add(f.Text & "|" & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                f.Close()
+            ElseIf onForm IsNot Nothing AndAlso handed.Add(f) Then
+                f.BeginInvoke(onForm, f)
+            End If
+        Next
+    End Sub
+
+    ' Raises Click on a control that has no PerformClick, as a mouse click would.
+    Public Shared Sub Click(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        timer.Dispose()
+    End Sub
+End Class

@@ -37,6 +37,14 @@ Public Class Modal
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
     End Sub
 
+    ' Types a file name into the form of a Mono file dialog and presses its Save (or Open) button.
+    Public Shared Sub ChooseFile(f As Form, path As String)
+        Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim dialog As Object = f.GetType().GetField("owner", Hidden).GetValue(f)
+        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = path
+        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Dispose()
     End Sub

@@ -1,0 +1,13 @@
+-- LIGHTERP: the tables that fmMain's job-history query reads.
+CREATE TABLE TBL_EMP (
+    EMP_ID      VARCHAR(20)  NOT NULL PRIMARY KEY,
+    EMP_NAME    NVARCHAR(50)
+);
+
+CREATE TABLE TBL_EMP_HIS (
+    EMP_ID      VARCHAR(20)  NOT NULL,
+    JOB_DT      DATETIME     NOT NULL,
+    JOB_TYPE    NVARCHAR(50),
+    JOB_TABLE   NVARCHAR(50),
+    JOB_RESULT  NVARCHAR(50)
+);

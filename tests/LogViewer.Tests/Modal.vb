@@ -5,13 +5,14 @@ Imports System.Reflection
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ' Test helper: answers the modal windows that a job opens, on the test's own thread. Each message
-' box is noted as "caption|text" and closed; any other form is handed once to onForm, after the
-' tick, so that a message box it opens is answered in turn.
+' box is noted as "caption|text" and closed; any other form is handed once to onForm, on the tick
+' after it is first seen (when it has settled) and after that tick, so that a message box it opens is answered in turn.
 Public Class Modal
     Implements IDisposable
     Public ReadOnly Messages As New List(Of String)
     Private ReadOnly timer As New Timer With {.Interval = 50}
     Private ReadOnly onForm As Action(Of Form)
+    Private ReadOnly seen As New HashSet(Of Form)
     Private ReadOnly handed As New HashSet(Of Form)
 
     Public Sub New(Optional onForm As Action(Of Form) = Nothing)
@@ -26,7 +27,7 @@ Public Class Modal
             If f.GetType().Name = "MessageBoxForm" Then
                 Messages.Add(f.Text & "|" & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 f.Close()
-            ElseIf onForm IsNot Nothing AndAlso handed.Add(f) Then
+            ElseIf onForm IsNot Nothing AndAlso Not seen.Add(f) AndAlso handed.Add(f) Then
                 f.BeginInvoke(onForm, f)
             End If
         Next

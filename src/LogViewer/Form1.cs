@@ -106,7 +106,11 @@ namespace LogViewer
         {
             m_theData = data;
             // Rows are always shown in Timestamp order, whatever order the file holds them in.
-            LogList.DataSource = new DataView(data, null, "Timestamp", DataViewRowState.CurrentRows);
+            DataView view = new DataView(data, null, "Timestamp", DataViewRowState.CurrentRows);
+            // The list takes no new rows; with AllowNew, Mono's grid edits the new-row slot of an
+            // empty log when it gets the focus, and fails.
+            view.AllowNew = false;
+            LogList.DataSource = view;
             setColumns(new string[] {"Timestamp", "Record Name", "Record Class", "SubSystem Type"});
         }
 
@@ -173,6 +177,9 @@ namespace LogViewer
             m_style.GridColumnStyles.AddRange(
                 (DataGridColumnStyle[])(newStyles.ToArray(typeof(DataGridColumnStyle))));
 
+            // Mono refuses a second style with the same mapping name, so the style is taken out
+            // before it is added again to make the grid rebuild its columns.
+            LogList.TableStyles.Remove(m_style);
             LogList.TableStyles.Add(m_style);
             LogList.Select(0);
             detailView(dv[0].Row);

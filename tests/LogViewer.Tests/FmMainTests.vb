@@ -3,6 +3,8 @@ Imports System.Reflection
 Imports Microsoft.Win32
 Imports LogViewer
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class FmMainTests
     Private Shared Sub SetServer(path As String, port As String)
         Registry.CurrentUser.CreateSubKey("SOFTWARE").DeleteSubKeyTree(REGKEY_APPNAME, False)

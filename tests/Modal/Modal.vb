@@ -2,11 +2,10 @@ Imports System.Collections.Generic
 Imports System.Linq
 Imports System.Reflection
 
-<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ' Test helper: answers the modal windows that a job opens, on the test's own thread. Each message
-' box is noted as "caption|text" and closed; any other form is handed once to onForm, on the tick
-' after it is first seen (when it has settled) and after that tick, so that a message box it opens is answered in turn.
+' box is noted as "caption|text" and closed. Any other form is handed once to onForm, on the tick
+' after the one that first sees it (once it has settled), and run after that tick, so that a
+' message box it opens is answered in turn.
 Public Class Modal
     Implements IDisposable
     Public ReadOnly Messages As New List(Of String)
@@ -42,6 +41,11 @@ Public Class Modal
     Public Shared Sub ChooseFile(f As Form, path As String)
         Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
         Dim dialog As Object = f.GetType().GetField("owner", Hidden).GetValue(f)
+        ' The dialog opens in the last folder it showed; a folder since deleted leaves it unable to
+        ' open anything, so it is first taken to the file's own folder.
+        Dim view As Object = GetType(FileDialog).GetField("mwfFileView", Hidden).GetValue(dialog)
+        view.GetType().GetMethod("ChangeDirectory", {GetType(Object), GetType(String), GetType(String)}).
+            Invoke(view, {Nothing, IO.Path.GetDirectoryName(path), GetType(FileDialog).GetProperty("CustomFilter", Hidden).GetValue(dialog)})
         CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = path
         CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
     End Sub

@@ -1,0 +1,40 @@
+using System.Collections;
+using System.Data;
+
+namespace LogViewer
+{
+	/// <summary>
+	/// A record's fields, taken from its row of the log table.
+	/// </summary>
+	public class RecordInstance : ElementTypeInstance
+	{
+		private Element[] m_elements;
+		private string m_recordName;
+		private DataRow m_row;
+
+		public RecordInstance(Element[] elements, string recordName, DataRow row)
+		{
+			m_elements = elements;
+			m_recordName = recordName;
+			m_row = row;
+		}
+
+		protected override IList getValues()
+		{
+			Hashtable values = new Hashtable();
+			foreach(Element e in m_elements)
+			{
+				if(e.Name != null && m_row.Table.Columns.Contains(e.Name))
+				{
+					values[e.Name] = m_row[e.Name];
+				}
+			}
+			return elementValues(m_elements, values);
+		}
+
+		public override string ToString()
+		{
+			return m_recordName;
+		}
+	}
+}

@@ -8,7 +8,7 @@ export LANG=ko_KR.UTF-8 MONO_IOMAP=all
 status=0
 out=$(mktemp)
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
-  (cd "$(dirname "$dll")" && mono "$runner" "$(basename "$dll")") | tee -a "$out" || status=1
+  (cd "$(dirname "$dll")" && mono "$runner" "$(basename "$dll")" -noshadow) | tee -a "$out" || status=1
 done
 awk '/Total:/ { gsub(",", ""); t += $3; f += $7 + $5 } END { print t - f " passed, " f " failed" }' "$out"
 rm -f "$out"

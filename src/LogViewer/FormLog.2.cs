@@ -1,11 +1,9 @@
 /*
- * Holds one telemetry record (time, position and optional sensor series) and turns it into
- * spreadsheet cells, along with a few small data holders, a month calendar drawn without visual
- * styles, and the program entry point. A Log's Extra arrays drive its columns: each non-null array
- * adds one column per element, named with its prefix and a 1-based index. ToExcelHeader and ToDict
- * use only the record's own series. ToLogsDict and ToExcelRow instead start from the shared key
- * set in FormLog.LogsDict and fill in the shared job name, so every exported row has a cell for
- * each shared column.
+ * The other part of Log: ToExcelHeader names a record's own columns, and ToLogsDict fills the
+ * shared key set in FormLog.LogsDict with the shared job name, so every row has a cell for each
+ * shared column; each non-null Extra array adds one column per element, named with its prefix and
+ * a 1-based index. Also a few small data holders, a month calendar drawn without visual styles,
+ * and the program entry point.
  */
 using System;
 using System.Collections.Generic;
@@ -21,33 +19,8 @@ using Newtonsoft.Json.Linq;
 
 namespace LogViewer
 {
-    public class Log
+    partial class Log
     {
-        public DateTime timestamp;
-        public double lat, lon;
-        /// <summary>
-        /// Must be non-null before any conversion method runs, since each reads its arrays without
-        /// a check; a null array just adds no columns.
-        /// </summary>
-        public Extra extra;
-
-        /// <summary>
-        /// Returns the ToLogsDict values in that dictionary's enumeration order, so a row lines up
-        /// with a header only if the header lists the same keys in that order.
-        /// </summary>
-        public object[] ToExcelRow()
-        {
-            List<string> valori = new List<string>();
-
-            foreach (string valore in ToLogsDict().Values)
-            {
-                valori.Add(valore);
-            }
-
-            object[] row = valori.ToArray();
-            return row;
-        }
-
         /// <summary>
         /// Example: press of length 2, temps null and volt of length 1 give lavoro, timestamp, lat,
         /// lon, press1, press2 and volt1.
@@ -77,38 +50,6 @@ namespace LogViewer
             string[] headerRow = header.ToArray();
 
             return headerRow;
-        }
-
-        /// <summary>
-        /// Gives the same keys as ToExcelHeader, with values from this record only; "lavoro" is
-        /// always left empty here.
-        /// </summary>
-        public Dictionary<string, string> ToDict()
-        {
-            Dictionary<string, string> dict = new Dictionary<string, string>();
-
-            dict.Add("lavoro", "");
-            // ToString uses the current culture, so under an Italian culture a latitude of 45.5
-            // becomes "45,5" and the date order follows that culture too.
-            dict.Add("timestamp", this.timestamp.ToString());
-            dict.Add("lat", this.lat.ToString());
-            dict.Add("lon", this.lon.ToString());
-
-            // Add would throw on a duplicate key, but the distinct prefixes and indices keep every
-            // key unique.
-            if (extra.press != null) for (int i = 1; i <= extra.press.Length; i++) dict.Add("press" + i, extra.press[i - 1].ToString());
-            if (extra.temps != null) for (int i = 1; i <= extra.temps.Length; i++) dict.Add("temps" + i, extra.temps[i - 1].ToString());
-            if (extra.volt != null) for (int i = 1; i <= extra.volt.Length; i++) dict.Add("volt" + i, extra.volt[i - 1].ToString());
-            if (extra.inclin != null) for (int i = 1; i <= extra.inclin.Length; i++) dict.Add("inclin" + i, extra.inclin[i - 1].ToString());
-            if (extra.kili != null) for (int i = 1; i <= extra.kili.Length; i++) dict.Add("kili" + i, extra.kili[i - 1].ToString());
-            if (extra.gasolio != null) for (int i = 1; i <= extra.gasolio.Length; i++) dict.Add("gasolio" + i, extra.gasolio[i - 1].ToString());
-            if (extra.ultras != null) for (int i = 1; i <= extra.ultras.Length; i++) dict.Add("ultras" + i, extra.ultras[i - 1].ToString());
-            if (extra.pross != null) for (int i = 1; i <= extra.pross.Length; i++) dict.Add("pross" + i, extra.pross[i - 1].ToString());
-            if (extra.balle != null) for (int i = 1; i <= extra.balle.Length; i++) dict.Add("balle" + i, extra.balle[i - 1].ToString());
-            if (extra.piante != null) for (int i = 1; i <= extra.piante.Length; i++) dict.Add("piante" + i, extra.piante[i - 1].ToString());
-            if (extra.litri != null) for (int i = 1; i <= extra.litri.Length; i++) dict.Add("litri" + i, extra.litri[i - 1].ToString());
-
-            return dict;
         }
 
         /// <summary>
@@ -151,21 +92,6 @@ namespace LogViewer
         public double lon;
     }
 
-    public class Extra
-    {
-        public double[] press;
-        public double[] temps;
-        public double[] volt;
-        public double[] inclin;
-        public double[] kili;
-        public double[] gasolio;
-        public double[] ultras;
-        public double[] pross;
-        public double[] balle;
-        public double[] piante;
-        public double[] litri;
-    }
-
     public class Info
     {
         public string ID;
@@ -178,22 +104,6 @@ namespace LogViewer
         public string ipBox2;
         public int timeout;
     }
-    public class DayWorks
-    {
-        /// <summary>
-        /// Stores the caller's list reference, not a copy, so later changes to that list are seen
-        /// through works.
-        /// </summary>
-        public DayWorks(string day, List<string> works)
-        {
-            this.day = day;
-            this.works = works;
-        }
-
-        public string day;
-        public List<string> works;
-    }
-
     public class MyMonthCalendar : MonthCalendar
     {
         [System.Runtime.InteropServices.DllImport("uxtheme.dll", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Unicode)]

@@ -560,13 +560,11 @@ namespace LogViewer
         }
 
         /// <summary>
-        /// EPPlus needs LicenseContext set before the package is created. Exports all of logs,
-        /// covering every day of the job, as a header row from the LogsDict keys and one row per
-        /// log.
+        /// Exports all of logs, covering every day of the job, as a header row from the LogsDict
+        /// keys and one row per log.
         /// </summary>
         private void buttonExportExcel_Click(object sender, EventArgs e)
         {
-            ExcelPackage.LicenseContext = LicenseContext.NonCommercial;
             using (ExcelPackage excel = new ExcelPackage())
             {
                 excel.Workbook.Worksheets.Add("Worksheet1");

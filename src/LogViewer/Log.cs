@@ -16,7 +16,7 @@ namespace LogViewer
     /// member added here is ignored by serialization.
     /// </summary>
     [JsonObject(MemberSerialization.OptIn)]
-    class Log
+    partial class Log
     {
         /// <summary>
         /// ScaricaLog sets this from the log folder name instead of from JSON, and ToDict leaves it

@@ -47,8 +47,8 @@ namespace LogViewer
         DateTime dateSelected;
         public static string nomeLavoro;
         /// <summary>
-        /// Shared with Log and Extra: each Extra.ToDict call overwrites it, and the export takes
-        /// its header keys and row length from it.
+        /// Set by the export from a log's ToDict; the export takes its header keys from it, and
+        /// Log.ToExcelRow its row layout.
         /// </summary>
         public static Dictionary<string, string> LogsDict;
 
@@ -590,8 +590,8 @@ namespace LogViewer
                 }
                 headerRow.Add(headerList.ToArray());
 
-                // Determine the header range (e.g. A1:D1)
-                var headerRange = "A1:" + Char.ConvertFromUtf32(headerRow[0].Length + 64) + "1";
+                // Determine the header range (e.g. A1:D1, or A1:BB1 for 54 columns)
+                var headerRange = "A1:" + ExcelCellBase.GetAddress(1, headerRow[0].Length);
 
                 // Target a worksheet
                 var worksheet = excel.Workbook.Worksheets["Worksheet1"];

@@ -2,8 +2,8 @@
  * Turns one downloaded log entry into flat string key/value maps for the spreadsheet export. Log
  * holds the time, the position and an Extra block of sensor arrays. Log.ToDict puts lat and lon
  * first and then copies 52 named values from Extra.ToDict. ToExcelRow orders those values by the
- * keys of FormLog.LogsDict. Extra.ToDict also reassigns FormLog.LogsDict on every call, so any
- * ToDict or ToExcelRow call changes the key set the form reads next for header and row layout.
+ * keys of FormLog.LogsDict, which the export sets from Log.ToDict, so each value stands under its
+ * own header.
  */
 using Newtonsoft.Json;
 using System;
@@ -111,8 +111,6 @@ namespace LogViewer
             // extra property.
             if (extra == null)
                 extra = new Extra();
-            // Besides returning the map, this call reassigns FormLog.LogsDict to the 52-key extra
-            // map.
             var extraDict = extra.ToDict();
             var allDict = new Dictionary<string, string> { };
             // String concatenation formats the double with the current culture, so 45.5 becomes
@@ -241,9 +239,8 @@ namespace LogViewer
 
         /// <summary>
         /// Maps the sensor arrays to 52 named string values. The first 12 keys each come from
-        /// element 0 of one array, except that inclin feeds three of them. The other 40 keys are
-        /// always empty strings. The result is stored in FormLog.LogsDict and the same instance is
-        /// returned, so the caller and the form share one dictionary object.
+        /// element 0 of one array, except that inclin feeds three of them; a missing array leaves
+        /// its keys empty. The other 40 keys are always empty strings.
         /// </summary>
         public Dictionary<string, string> ToDict()
         {
@@ -307,9 +304,8 @@ namespace LogViewer
             var allDict = new Dictionary<string, string> { };
             // Each source key takes element 0 only, formatted with the current culture: press =
             // [3.5, 7.0] gives BARRA_ESTENSIONE "3.5", or "3,5" under a decimal-comma culture.
-            // Each of the ten arrays mapped here must be present and non-empty for the method to
-            // return, because a key left out of allDict makes the copy loop throw
-            // KeyNotFoundException.
+            // An array that is missing leaves its keys out of allDict, and the copy loop then
+            // writes them as empty strings.
             if (press!=null)
             allDict["BARRA_ESTENSIONE"] = press[0] + "";
             if (pross != null)
@@ -383,11 +379,8 @@ namespace LogViewer
             // listed would be dropped.
             foreach (var valueKey in valueList)
             {
-                valueDictionary[valueKey] = allDict[valueKey];
+                valueDictionary[valueKey] = allDict.ContainsKey(valueKey) ? allDict[valueKey] : "";
             }
-            // Shared state: the form takes the export header from LogsDict and ToExcelRow takes
-            // the row length from it, so every call here changes that layout.
-            FormLog.LogsDict = valueDictionary;
 
             return valueDictionary;
         }

@@ -45,14 +45,11 @@ public class FormLogTests : IDisposable
         return form;
     }
 
-    static void PickDay(FormLog form, int day)
+    static FormLog Shown(int day)
     {
+        FormLog form = Shown();
         Field<MonthCalendar>(form, "monthCalendar1").SetDate(new DateTime(2026, 12, day));
-    }
-
-    static string[] Items(ComboBox box)
-    {
-        return box.Items.Cast<string>().ToArray();
+        return form;
     }
 
     [Fact]
@@ -102,6 +99,116 @@ public class FormLogTests : IDisposable
             Assert.True(line.Visible);
             typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(line, new object[] { EventArgs.Empty });
             Assert.Equal(new[] { 1, 2, 3, 4, 5, 5, 4, 3, 2 }, line.Items);
+        }
+    }
+
+    static string[] Points(Series s)
+    {
+        return s.Points.Select(p => p.XValue + "=" + p.YValue).ToArray();
+    }
+
+    [Fact]
+    public void CalendarBoldsDaysWithLogs()
+    {
+        using(FormLog form = new FormLog("demo"))
+        {
+            Assert.Equal(new[] { new DateTime(2026, 12, 15), new DateTime(2026, 12, 16) },
+                Field<MonthCalendar>(form, "monthCalendar1").BoldedDates.OrderBy(d => d));
+        }
+    }
+
+    [Fact]
+    public void PickDayListsItsJobs()
+    {
+        using(FormLog form = Shown(15))
+        {
+            ComboBox jobs = Field<ComboBox>(form, "comboBoxLavori");
+            Label label = Field<Label>(form, "labelDate");
+            Assert.Equal(new[] { "Scavo" }, jobs.Items.Cast<string>());
+            Assert.Equal("Scavo", jobs.Text);
+            Assert.Equal("Nome lavoro: ", label.Text);
+            Assert.Equal(3, Field<List<Log>>(form, "logsOfDay").Count);
+            Field<MonthCalendar>(form, "monthCalendar1").SetDate(new DateTime(2026, 12, 16));
+            Assert.Equal(new[] { "Potatura", "Scavo" }, jobs.Items.Cast<string>());
+            Assert.Equal("Selezionare un lavoro: ", label.Text);
+            Assert.True(jobs.DroppedDown);
+            jobs.DroppedDown = false;
+            Field<MonthCalendar>(form, "monthCalendar1").SetDate(new DateTime(2026, 12, 17));
+            Assert.Empty(jobs.Items);
+            Assert.Equal("Nessun dato disponibile", label.Text);
+        }
+    }
+
+    [Fact]
+    public void PickJobDownloadsLogsDrawsRouteAndChartsFirstSensor()
+    {
+        using(FormLog form = Shown(16))
+        {
+            ComboBox jobs = Field<ComboBox>(form, "comboBoxLavori");
+            jobs.DroppedDown = false;
+            jobs.SelectedItem = "Potatura";
+            Assert.True(File.Exists("Tmp/Log/Potatura/202612160800/position.json") && File.Exists("Tmp/Log/Potatura/202612160800/extra.json"));
+            Assert.True(File.Exists("Tmp/Log/Potatura/202612160830/position.json"));
+            Assert.False(File.Exists("Tmp/Log/Potatura/202612160830/extra.json"));
+            Assert.Single(Field<List<Log>>(form, "logsOfDay"));
+            XUICircleProgressBar progress = Field<XUICircleProgressBar>(form, "xuiCircleProgressBar1");
+            Assert.Equal(75, progress.Percentage);
+            Assert.False(progress.Visible);
+
+            Field<MonthCalendar>(form, "monthCalendar1").SetDate(new DateTime(2026, 12, 15));
+            GMapControl map = Field<GMapControl>(form, "gMap");
+            GMapOverlay route = map.Overlays.Single();
+            Assert.Equal(new[] { 45.4642, 45.4652 }, route.Markers.Select(m => m.Position.Lat));
+            Assert.Equal(new[] { "09:00:00", "10:00:00" }, route.Markers.Select(m => m.ToolTipText));
+            Assert.Equal(new[] { 45.4642, 45.4652 }, route.Polygons.Single().Points.Select(p => p.Lat));
+            Assert.Equal(new PointLatLng(45.4652, 9.1915), map.Position);
+            Assert.Equal(20, map.Zoom);
+            ComboBox sensors = Field<ComboBox>(form, "comboBoxSensori");
+            Assert.Equal(new[] { "PRESSOSTATO", "TEMPERATURA", "VOLT", "INCLINOMETRO", "KILI", "GASOLIO", "PROSSIMETRO", "BALLE", "PIANTE", "LITRI" },
+                sensors.Items.Cast<string>());
+            Assert.Equal("PRESSOSTATO", sensors.Text);
+            Chart chart = Field<Chart>(form, "chartSensore");
+            Assert.Equal(new[] { "PRESSOSTATO1", "PRESSOSTATO2", "PRESSOSTATO3" }, chart.Series.Select(s => s.Name));
+            Assert.Equal(new[] { "10:00:00=9" }, Points(chart.Series["PRESSOSTATO3"]));
+        }
+    }
+
+    [Fact]
+    public void PickSensorChartsOneLinePerElement()
+    {
+        using(FormLog form = Shown(15))
+        {
+            ComboBox sensors = Field<ComboBox>(form, "comboBoxSensori");
+            Chart chart = Field<Chart>(form, "chartSensore");
+            sensors.SelectedItem = "INCLINOMETRO";
+            Assert.Equal(new[] { "INCLINOMETRO1", "INCLINOMETRO2", "INCLINOMETRO3" }, chart.Series.Select(s => s.Name));
+            Assert.Equal(new[] { "09:00:00=20", "09:30:00=21", "10:00:00=22" }, Points(chart.Series["INCLINOMETRO2"]));
+            sensors.SelectedItem = "LITRI";
+            Assert.Equal(new[] { "09:00:00=120", "09:30:00=120" }, Points(chart.Series.Single()));
+        }
+    }
+
+    [Fact]
+    public void ExportWritesEveryLogUnderItsHeaders()
+    {
+        string path = Path.Combine(work, "export.xlsx");
+        using(FormLog form = Shown(15))
+        using(new Modal(f => { if(f.GetType().Name == "DialogForm") Modal.ChooseFile(f, path); }))
+        {
+            Field<Button>(form, "buttonExportExcel").PerformClick();
+        }
+        using(ExcelPackage package = new ExcelPackage(new FileInfo(path)))
+        {
+            ExcelWorksheet sheet = package.Workbook.Worksheets[1];
+            Func<int, string, string> cell = (row, header) =>
+                sheet.Cells[row, Enumerable.Range(1, 54).Single(c => sheet.Cells[1, c].Text == header)].Text;
+            Assert.Equal(54, sheet.Dimension.End.Column);
+            Assert.Equal(new[] { "lat", "lon", "BARRA_ESTENSIONE" }, Enumerable.Range(1, 3).Select(c => sheet.Cells[1, c].Text));
+            Assert.True(Enumerable.Range(1, 54).All(c => sheet.Cells[1, c].Style.Font.Bold));
+            Assert.Equal(new[] { "45.4642", "0", "45.4652", "45.47" }, Enumerable.Range(2, 4).Select(r => cell(r, "lat")));
+            Assert.Equal(new[] { "3.5", "4", "4.5", "5" }, Enumerable.Range(2, 4).Select(r => cell(r, "BARRA_ESTENSIONE")));
+            Assert.Equal(new[] { "10", "20", "30" }, new[] { "CABINA", "BENNA", "BRACCIO" }.Select(h => cell(2, h)));
+            Assert.Equal(new[] { "120", "120", "", "120" }, Enumerable.Range(2, 4).Select(r => cell(r, "MAG_LT_LOCK")));
         }
     }
 }

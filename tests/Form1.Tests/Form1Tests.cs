@@ -15,19 +15,11 @@ using Xunit;
 // binary-v1.log: Runtime Start 1.0.3.0, then Name Lookup "abc" with its string padded to 4 bytes.
 public class Form1Tests : IDisposable
 {
-    readonly string home = Environment.CurrentDirectory;
-    readonly string work = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
-
-    public Form1Tests()
-    {
-        Directory.CreateDirectory(work);
-        Environment.CurrentDirectory = work;
-    }
+    readonly WorkingFolder work = new WorkingFolder();
 
     public void Dispose()
     {
-        Environment.CurrentDirectory = home;
-        Directory.Delete(work, true);
+        work.Dispose();
     }
 
     static T Field<T>(Form1 form, string name)

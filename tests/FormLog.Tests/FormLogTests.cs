@@ -18,19 +18,11 @@ using Xunit;
 // (14:00); job Potatura on 16 December (08:00, and 08:30 without extra.json).
 public class FormLogTests : IDisposable
 {
-    readonly string home = Environment.CurrentDirectory;
-    readonly string work = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString());
-
-    public FormLogTests()
-    {
-        Directory.CreateDirectory(work);
-        Environment.CurrentDirectory = work;
-    }
+    readonly WorkingFolder work = new WorkingFolder();
 
     public void Dispose()
     {
-        Environment.CurrentDirectory = home;
-        Directory.Delete(work, true);
+        work.Dispose();
     }
 
     static T Field<T>(FormLog form, string name)
@@ -191,7 +183,7 @@ public class FormLogTests : IDisposable
     [Fact]
     public void ExportWritesEveryLogUnderItsHeaders()
     {
-        string path = Path.Combine(work, "export.xlsx");
+        string path = Path.Combine(work.Path, "export.xlsx");
         using(FormLog form = Shown(15))
         using(new Modal(f => { if(f.GetType().Name == "DialogForm") Modal.ChooseFile(f, path); }))
         {

@@ -8,18 +8,11 @@ Imports LogViewer
 ' Each test works in a folder of its own with a system.ini that points at the sample logs (logs/).
 Public Class IPlogViewerTests
     Implements IDisposable
-    Private ReadOnly home As String = Environment.CurrentDirectory
     Private ReadOnly logs As String = Path.GetFullPath("logs")
-    Private ReadOnly work As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
-
-    Public Sub New()
-        Directory.CreateDirectory(work)
-        Environment.CurrentDirectory = work
-    End Sub
+    Private ReadOnly work As New WorkingFolder()
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Environment.CurrentDirectory = home
-        Directory.Delete(work, True)
+        work.Dispose()
     End Sub
 
     Private Function Shown(Optional ini As Boolean = True) As IPlogViewer

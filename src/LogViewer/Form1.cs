@@ -430,6 +430,10 @@ namespace LogViewer
                 (string[])removed.ToArray(typeof(string)));
             if(DialogResult.OK == dialog.ShowDialog(this)) {
                 setColumns(dialog.getDisplayed());
+                // setColumns shows the first record's details, so the first row becomes the
+                // current row as well (a new log starts there already, and Mono's grid refuses a
+                // current cell while the form is loading).
+                LogList.CurrentRowIndex = 0;
             }
             dialog.Dispose();
         }
@@ -622,8 +626,9 @@ namespace LogViewer
         private void RecordDetail_SelectedGridItemChanged(object sender, SelectedGridItemChangedEventArgs e) {
             GridItem item = RecordDetail.SelectedGridItem;
             if(item == null) return;
-            // The property label is used as the column name in the current row, so each label must
-            // equal a column name.
+            // A part of a field (an array item, a member of a structure) stands for the top-level
+            // field it belongs to, whose label is the column name in the current row.
+            while(item.Parent.GridItemType != GridItemType.Root) item = item.Parent;
             object value = getCurrentDataRow()[item.Label];
             // Only byte arrays go to the hex dump; any other value sets the array to null, and
             // updateHexView then returns without redrawing.

@@ -1,3 +1,4 @@
+using System;
 using System.Collections;
 using System.Data;
 
@@ -27,6 +28,11 @@ namespace LogViewer
 				if(e.Name != null && m_row.Table.Columns.Contains(e.Name))
 				{
 					values[e.Name] = m_row[e.Name];
+					// The table keeps an enum's number; the element's enum type gives its name.
+					if(e.ElementType == ElementType.Enum && m_row[e.Name] != DBNull.Value)
+					{
+						values[e.Name] = Enum.ToObject(e.RealType, m_row[e.Name]);
+					}
 				}
 			}
 			return elementValues(m_elements, values);

@@ -13,6 +13,7 @@ using Xunit;
 // earliest timestamp, a failed Socket Send (result 10054, nothing past the Conditional marker),
 // Name Lookup (subsystem ManagedRuntime with ManagedFlag) and Peer List (custom Peer values).
 // binary-v1.log: Runtime Start 1.0.3.0, then Name Lookup "abc" with its string padded to 4 bytes.
+// columns.log: two Socket Sends, of 4 data bytes "AAAA" and, a second later, "BBBB".
 public class Form1Tests : IDisposable
 {
     readonly WorkingFolder work = new WorkingFolder();
@@ -58,6 +59,15 @@ public class Form1Tests : IDisposable
         return TypeDescriptor.GetProperties(shown).Cast<PropertyDescriptor>().Select(p => p.Name + "=" + p.GetValue(shown)).ToArray();
     }
 
+    // Chooses the shown record's Data field, or the part of it that choose picks, and reads the
+    // first line of the hex pane.
+    static string[] DumpOfData(Form1 form, Func<GridItem, GridItem> choose)
+    {
+        PropertyGrid detail = Field<PropertyGrid>(form, "RecordDetail");
+        detail.SelectedGridItem = choose(detail.SelectedGridItem.Parent.GridItems.Cast<GridItem>().Single(i => i.Label == "Data"));
+        return Field<ListView>(form, "HexView").Items[0].SubItems.Cast<ListViewItem.ListViewSubItem>().Select(s => s.Text).ToArray();
+    }
+
     [Fact]
     public void OpenListsRecordsByTimestamp()
     {
@@ -82,15 +92,14 @@ public class Form1Tests : IDisposable
         {
             SelectRow(form, 2);
             Assert.Equal(new[] { "Socket Handle=42", "Remote Endpoint=10.0.0.7:8080", "Result=0", "Bytes Sent=16", "Data=Byte[16]" }, Details(form));
-            PropertyGrid detail = Field<PropertyGrid>(form, "RecordDetail");
-            GridItem data = detail.SelectedGridItem.Parent.GridItems.Cast<GridItem>().Single(i => i.Label == "Data");
-            detail.SelectedGridItem = data;
-            ListViewItem line = Field<ListView>(form, "HexView").Items[0];
             Assert.Equal(new[] { "0", "48 65 6C 6C 6F 2C 20 62 69 6E 61 72 79 21 00 01 ", "Hello, binary!.." },
-                line.SubItems.Cast<ListViewItem.ListViewSubItem>().Select(s => s.Text));
+                DumpOfData(form, data => data.GridItems[3]));
             SelectRow(form, 3);
             Assert.Equal(new[] { "Socket Handle=43", "Remote Endpoint=10.0.0.8:443", "Result=10054" }, Details(form));
+            SelectRow(form, 4);
+            Assert.Contains("State=Open", Details(form));
             SelectRow(form, 5);
+            PropertyGrid detail = Field<PropertyGrid>(form, "RecordDetail");
             object peer = TypeDescriptor.GetProperties(detail.SelectedObject)["Primary Peer"].GetValue(detail.SelectedObject);
             Assert.Equal("alpha", peer.ToString());
             Assert.Equal(new[] { "Host Name", "Address", "Port" }, TypeDescriptor.GetConverter(peer).GetProperties(peer).Cast<PropertyDescriptor>().Select(p => p.Name));
@@ -110,8 +119,9 @@ public class Form1Tests : IDisposable
     [Fact]
     public void ColumnsDialogChoosesShownColumnsInOrder()
     {
-        using(Form1 form = Opened("binary.log"))
+        using(Form1 form = Opened("columns.log"))
         {
+            SelectRow(form, 1);
             string offered = null;
             Action<ListBox, ListBox, Func<string, Button>> choose = null;
             using(new Modal(f =>
@@ -134,6 +144,7 @@ public class Form1Tests : IDisposable
                 Field<MenuItem>(form, "ChooseColumns").PerformClick();
                 Assert.Equal("Timestamp,Record Name,Record Class,SubSystem Type|Addresses,Arguments,Bytes Sent,Counters,Data,Debug Build,Host Name,Listeners,Peers,Primary Peer,Process Name,Record ID,Remote Endpoint,Request ID,Result,Runtime Version,Server,Socket Handle,State,Thread ID", offered);
                 Assert.Equal(new[] { "Timestamp", "Record Name", "Socket Handle", "SubSystem Type" }, ShownColumns(form));
+                Assert.Equal(new[] { "0", "41 41 41 41 ", "AAAA" }, DumpOfData(form, data => data));
                 choose = (shown, hidden, button) =>
                 {
                     hidden.SelectedItem = "Record Class";

@@ -612,15 +612,14 @@ namespace LogViewer
                 // Data rows start at row 2, column 1, directly under the header.
                 worksheet.Cells[2, 1].LoadFromArrays(dataRows);
 
-                // The dialog starts with nomeLavoro as the file name; the file is written whenever
-                // FileName is non-empty after the dialog closes.
+                // The dialog starts with nomeLavoro as the file name; the file is written only when
+                // the dialog returns OK with a non-empty FileName.
                 SaveFileDialog excelSalvato = new SaveFileDialog();
                 excelSalvato.Filter = "Excel format|*.xlsx";
                 excelSalvato.Title = "LOG EXPORT";
                 excelSalvato.FileName = nomeLavoro;
-                excelSalvato.ShowDialog();
 
-                if (excelSalvato.FileName != "")
+                if (excelSalvato.ShowDialog() == DialogResult.OK && excelSalvato.FileName != "")
                 {
                     FileInfo file = new FileInfo(excelSalvato.FileName);
                     excel.SaveAs(file);

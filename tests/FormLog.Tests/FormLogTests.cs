@@ -185,9 +185,16 @@ public class FormLogTests : IDisposable
     {
         string path = Path.Combine(work.Path, "export.xlsx");
         using(FormLog form = Shown(15))
-        using(new Modal(f => { if(f.GetType().Name == "DialogForm") Modal.ChooseFile(f, path); }))
         {
-            Field<Button>(form, "buttonExportExcel").PerformClick();
+            using(new Modal(f => { if(f.GetType().Name == "DialogForm") f.Close(); }))
+            {
+                Field<Button>(form, "buttonExportExcel").PerformClick();
+            }
+            Assert.Empty(Directory.GetFiles(work.Path));
+            using(new Modal(f => { if(f.GetType().Name == "DialogForm") Modal.ChooseFile(f, path); }))
+            {
+                Field<Button>(form, "buttonExportExcel").PerformClick();
+            }
         }
         using(ExcelPackage package = new ExcelPackage(new FileInfo(path)))
         {

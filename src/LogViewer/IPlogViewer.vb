@@ -23,7 +23,7 @@ Public Class IPlogViewer
       
         '１．必要な時に,iniファイルの作成
         If Dir(filename) <> "" Then
-            Dim reader As New StreamReader(filename)
+            Dim reader As New StreamReader(filename, System.Text.Encoding.GetEncoding("shift_jis"))
             Dim row As String = reader.ReadLine
             Dim temp2() As String
             Do Until IsNothing(row)

@@ -107,26 +107,37 @@ Public Class IPlogViewerTests
 
     <Fact>
     Public Sub CustomSaveReListAndSelectFolder()
+        Dim folder As String = Path.Combine(work.Path, "ログ置場")
+        Directory.CreateDirectory(folder)
+        For Each log In Directory.GetFiles(logs)
+            File.Copy(log, Path.Combine(folder, Path.GetFileName(log)))
+        Next
         Using f = Shown(), m As New Modal(Sub(d)
                                               If d.GetType().Name <> "DialogForm" Then Exit Sub
                                               Dim dialog = CType(d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), FolderBrowserDialog)
-                                              dialog.SelectedPath = logs
+                                              dialog.SelectedPath = folder
                                               CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), Button).PerformClick()
                                           End Sub)
             f.TabControl1.SelectedTab = f.TabPage2
             f.textBefolder.Text = "/"
             f.Bbefolder.PerformClick()
-            Assert.Equal(logs, f.textBefolder.Text)
+            Assert.Equal(folder, f.textBefolder.Text)
             f.Textsave1.Text = ""
             f.TextIP3.Text = "1"
             f.TextExt1.Text = "ログ"
             f.Bsave.PerformClick()
-            Assert.Equal({"BeforeFoleder=" & logs, "SaveFolderName=80", "SarverAddres=192.168.1.*", "Extension=ログ"},
+            Assert.Equal({"BeforeFoleder=" & folder, "SaveFolderName=80", "SarverAddres=192.168.1.*", "Extension=ログ"},
                          File.ReadAllLines("system.ini", Encoding.GetEncoding("shift_jis")))
             Assert.Equal("80", f.Textsave1.Text)
             Assert.Equal(2, Directory.GetFiles("80").Length)
             Directory.Delete("80", True)
             f.Bdetails.PerformClick()
+            Assert.Equal(2, Directory.GetFiles("80").Length)
+            Directory.Delete("80", True)
+        End Using
+        Using again As New IPlogViewer()
+            again.Show()
+            Assert.Equal(folder, again.textBefolder.Text)
             Assert.Equal(2, Directory.GetFiles("80").Length)
         End Using
     End Sub

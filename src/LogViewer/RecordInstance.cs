@@ -27,12 +27,13 @@ namespace LogViewer
 			{
 				if(e.Name != null && m_row.Table.Columns.Contains(e.Name))
 				{
-					values[e.Name] = m_row[e.Name];
+					object value = m_row[e.Name];
 					// The table keeps an enum's number; the element's enum type gives its name.
-					if(e.ElementType == ElementType.Enum && m_row[e.Name] != DBNull.Value)
+					if(e.ElementType == ElementType.Enum && value != DBNull.Value)
 					{
-						values[e.Name] = Enum.ToObject(e.RealType, m_row[e.Name]);
+						value = Enum.ToObject(e.RealType, value);
 					}
+					values[e.Name] = value;
 				}
 			}
 			return elementValues(m_elements, values);

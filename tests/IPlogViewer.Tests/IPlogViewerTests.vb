@@ -108,10 +108,7 @@ Public Class IPlogViewerTests
     <Fact>
     Public Sub CustomSaveReListAndSelectFolder()
         Dim folder As String = Path.Combine(work.Path, "ログ置場")
-        Directory.CreateDirectory(folder)
-        For Each log In Directory.GetFiles(logs)
-            File.Copy(log, Path.Combine(folder, Path.GetFileName(log)))
-        Next
+        IPlogViewer.CopyDirectory(logs, folder)
         Using f = Shown(), m As New Modal(Sub(d)
                                               If d.GetType().Name <> "DialogForm" Then Exit Sub
                                               Dim dialog = CType(d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), FolderBrowserDialog)

@@ -191,7 +191,9 @@ Module modFormFunction
     Public Function Reg_Get_Value(rKey1 As String, rKey2 As String, sVal As String, dVal As String) As String
         Dim str As String
         Try
-            str = CType(Registry.CurrentUser.OpenSubKey(rKey1).OpenSubKey(rKey2).GetValue(sVal, Nothing), String)
+            Using rootKey As RegistryKey = Registry.CurrentUser.OpenSubKey(rKey1), appKey As RegistryKey = rootKey.OpenSubKey(rKey2)
+                str = CType(appKey.GetValue(sVal, Nothing), String)
+            End Using
             If IsNothing(str) Then
                 Reg_Set_Value(rKey1, rKey2, sVal, dVal)
                 Reg_Get_Value = CType(Registry.CurrentUser.GetValue(rKey1 & "\" & rKey2 & "\" & sVal, dVal), String)
@@ -207,9 +209,9 @@ Module modFormFunction
         Try
             ' CreateSubKey opens the key when it already exists. Errors are shown to the user and
             ' not rethrown.
-            Dim regKey As RegistryKey = Registry.CurrentUser.CreateSubKey(rKey1).CreateSubKey(rKey2)
-            regKey.SetValue(sVal, dVal)
-            regKey.Close()
+            Using rootKey As RegistryKey = Registry.CurrentUser.CreateSubKey(rKey1), regKey As RegistryKey = rootKey.CreateSubKey(rKey2)
+                regKey.SetValue(sVal, dVal)
+            End Using
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "레지스트리 오류 / 사용함수:Reg_Set_Value")
@@ -217,8 +219,8 @@ Module modFormFunction
     End Sub
     '------------------------------------------------------------------------------------------------------------------------------------
     Public Function funcDataBaseConnect() As Boolean
-        DbUserId = "sa"
-        DbUserPassword = "<DB_PASSWORD>"
+        DbUserId = Configuration.ConfigurationManager.AppSettings("DbUserId")
+        DbUserPassword = Configuration.ConfigurationManager.AppSettings("DbUserPassword")
         DbInitialCatalog = "LIGHTERP"
         DbConnectionTimeout = 5
         Dim TempConnectState As Boolean = False

@@ -89,7 +89,7 @@ namespace LogViewer
             // Any failure, from opening the file or from parsing it, ends in the same message, and
             // the current data stays as it was.
             try {
-               FileStream fs = new FileStream(fileName, System.IO.FileMode.Open);
+               FileStream fs = new FileStream(fileName, System.IO.FileMode.Open, FileAccess.Read, FileShare.ReadWrite);
                try {
                         DataTable data = LogParser.ParseLog(fs, LogViewer.Form1.g_logFormat);
                         setData(data);
@@ -181,8 +181,10 @@ namespace LogViewer
             // before it is added again to make the grid rebuild its columns.
             LogList.TableStyles.Remove(m_style);
             LogList.TableStyles.Add(m_style);
-            LogList.Select(0);
-            detailView(dv[0].Row);
+            if(dv.Count > 0) {
+                LogList.Select(0);
+                detailView(dv[0].Row);
+            }
             LogList.Refresh();
         }
 
@@ -432,8 +434,8 @@ namespace LogViewer
                 setColumns(dialog.getDisplayed());
                 // setColumns shows the first record's details, so the first row becomes the
                 // current row as well (a new log starts there already, and Mono's grid refuses a
-                // current cell while the form is loading).
-                LogList.CurrentRowIndex = 0;
+                // current cell while the form is loading). Without records there is no row.
+                if(m_theData != null && m_theData.Rows.Count > 0) LogList.CurrentRowIndex = 0;
             }
             dialog.Dispose();
         }
@@ -546,7 +548,7 @@ namespace LogViewer
                 }
 
                 // a priori estimate:
-                int cpl = (int) Math.Floor((HexView.Columns[2].Width - m_padWidth) / m_charWidth);
+                int cpl = Math.Max(0, (int) Math.Floor((HexView.Columns[2].Width - m_padWidth) / m_charWidth));
 
                 Graphics grfx = this.CreateGraphics();
                 bool cont;
@@ -567,7 +569,7 @@ namespace LogViewer
                     if(!cont) {
                         cpl -=1;
                     }
-                } while(!cont);
+                } while(!cont && cpl > 0);
                 grfx.Dispose();
 
                 // A column too narrow for even one byte leaves the old rows in place.

@@ -71,8 +71,12 @@ public class Form1Tests : IDisposable
     [Fact]
     public void OpenListsRecordsByTimestamp()
     {
-        File.WriteAllBytes("binary.log", new byte[0]);
-        Modal modal = new Modal(f => Modal.ChooseFile(f, Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "binary.log")));
+        byte[] bad = File.ReadAllBytes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "columns.log"));
+        bad[0x19] = 0; // the first record's endpoint now has address family 0
+        File.WriteAllBytes("binary.log", bad);
+        File.WriteAllBytes("empty.log", new byte[0]);
+        string chosen = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "binary.log");
+        Modal modal = new Modal(f => { if(f is ColumnChooser) f.AcceptButton.PerformClick(); else Modal.ChooseFile(f, chosen); });
         using(modal)
         using(Form1 form = Opened(null))
         {
@@ -82,6 +86,12 @@ public class Form1Tests : IDisposable
             Assert.Equal(new[] { "Timestamp", "Record Name", "Record Class", "SubSystem Type" }, ShownColumns(form));
             Assert.Equal(new[] { "9", "0", "1", "1", "2", "3" }, Column(form, "Record ID"));
             Assert.Equal(DateTime.FromFileTime((1796000000 + 5 + 11644473600L) * 10000000).ToString(), Column(form, "Timestamp")[0]);
+            // A log with no records is valid: it shows an empty list.
+            chosen = Path.GetFullPath("empty.log");
+            Field<MenuItem>(form, "OpenItem").PerformClick();
+            Assert.Equal(new[] { "|Invalid log file" }, modal.Messages);
+            Assert.Empty(Column(form, "Record Name"));
+            Field<MenuItem>(form, "ChooseColumns").PerformClick();
         }
     }
 
@@ -94,6 +104,9 @@ public class Form1Tests : IDisposable
             Assert.Equal(new[] { "Socket Handle=42", "Remote Endpoint=10.0.0.7:8080", "Result=0", "Bytes Sent=16", "Data=Byte[16]" }, Details(form));
             Assert.Equal(new[] { "0", "48 65 6C 6C 6F 2C 20 62 69 6E 61 72 79 21 00 01 ", "Hello, binary!.." },
                 DumpOfData(form, data => data.GridItems[3]));
+            // Too narrow for one byte a line, the hex pane keeps its lines.
+            form.Width = 440;
+            Assert.Equal("Hello, binary!..", Field<ListView>(form, "HexView").Items[0].SubItems[2].Text);
             SelectRow(form, 3);
             Assert.Equal(new[] { "Socket Handle=43", "Remote Endpoint=10.0.0.8:443", "Result=10054" }, Details(form));
             SelectRow(form, 4);

@@ -223,7 +223,11 @@ namespace LogViewer
             xuiCircleProgressBar1.Width = xuiCircleProgressBar1.Height;
             xuiCircleProgressBar1.Percentage = 0;
             xuiCircleProgressBar1.Visible = true;
-            if (!ConnettiServer()) return false;
+            if (!ConnettiServer())
+            {
+                xuiCircleProgressBar1.Visible = false;
+                return false;
+            }
             var listaDirLog = ContenutoDirServer("/Log/" + lavoro);
             foreach (string daddc in listaDirLog)// VEDIAMO SE ci sono dati all interno 
             {
@@ -565,6 +569,8 @@ namespace LogViewer
         /// </summary>
         private void buttonExportExcel_Click(object sender, EventArgs e)
         {
+            // Before any job is loaded there are no logs and no header to write.
+            if (logs == null || (logs.Count == 0 && FormLog.LogsDict == null)) return;
             using (ExcelPackage excel = new ExcelPackage())
             {
                 excel.Workbook.Worksheets.Add("Worksheet1");

@@ -184,8 +184,11 @@ public class FormLogTests : IDisposable
     public void ExportWritesEveryLogUnderItsHeaders()
     {
         string path = Path.Combine(work.Path, "export.xlsx");
-        using(FormLog form = Shown(15))
+        using(FormLog form = Shown())
         {
+            // Before a day is picked there is nothing to export, and no dialog opens.
+            Field<Button>(form, "buttonExportExcel").PerformClick();
+            Field<MonthCalendar>(form, "monthCalendar1").SetDate(new DateTime(2026, 12, 15));
             using(new Modal(f => { if(f.GetType().Name == "DialogForm") f.Close(); }))
             {
                 Field<Button>(form, "buttonExportExcel").PerformClick();

@@ -80,7 +80,6 @@ Public Class IPlogViewer
             ds = d.ToString()
             Combday.Items.Add(ds)
         Next d
-        Combday.SelectedIndex = Now.Day - 1
 
 
         With Combmonth
@@ -97,11 +96,12 @@ Public Class IPlogViewer
             .Items.Add("Nov")
             .Items.Add("Dec")
             ' Changing the month raises Combmonth_SelectedIndexChanged, which clears and rebuilds
-            ' Combday. The selection made above does not carry over. Month order must stay Jan to
-            ' Dec for this index to work.
+            ' Combday, so today is selected after it. Month order must stay Jan to Dec for this
+            ' index to work.
             .SelectedIndex = Now.Month - 1
 
         End With
+        Combday.SelectedIndex = Now.Day - 1
 
 
     End Sub
@@ -122,7 +122,7 @@ Public Class IPlogViewer
         '絞り込み機能
         '月を取得
         If Dir(path) <> "" Then
-            Dim reader As New StreamReader(path)
+            Using reader As New StreamReader(path)
             Dim row_p As String = reader.ReadLine
             ' Both patterns are substring tests on field 3. They depend on Combmonth holding the
             ' same month names the log writes.
@@ -177,7 +177,7 @@ Public Class IPlogViewer
                 row_p = reader.ReadLine()
 
             Loop
-            reader.Close()
+            End Using
         End If
     End Sub
 
@@ -186,11 +186,11 @@ Public Class IPlogViewer
         Combday.Items.Clear()
         Dim day As Integer
 
-        ' Feb always gets 28 days here.
+        ' Feb gets 29 days in a leap year of Combyear.
         day = 31
         Select Case Combmonth.Text
             Case "Feb"
-                day = 28
+                day = If(Date.IsLeapYear(Val(Combyear.Text)), 29, 28)
             Case "Apr"
                 day = 30
             Case "Jun"
@@ -524,6 +524,7 @@ Public Class IPlogViewer
             Dim i As Integer
 
             day.Name = Combday.Text & "日"
+            Chartday.Titles.Clear()
             Chartday.Titles.Add(Combyear.Text & "/" & Combmonth.Text)
 
             Chartday.ChartAreas(0).AxisX.Interval = 1

@@ -42,10 +42,16 @@ Public Class IPlogViewerTests
             Assert.Equal(Enumerable.Range(2010, Now.Year - 2009).Select(Function(y) y.ToString()), f.Combyear.Items.Cast(Of String)())
             Assert.Equal(Now.Year.ToString(), f.Combyear.Text)
             Assert.Equal({"Jan", "Feb", "Mar", "Apr", "May", "Jun", "Jul", "Aug", "Sep", "Oct", "Nov", "Dec"}, f.Combmonth.Items.Cast(Of String)())
+            Assert.Equal(Now.Day - 1, f.Combday.SelectedIndex)
+            f.Combyear.Text = "2025"
             f.Combmonth.Text = "Jan"
             Assert.Equal(31, f.Combday.Items.Count)
             f.Combmonth.Text = "Feb"
             Assert.Equal(28, f.Combday.Items.Count)
+            f.Combyear.Text = "2024"
+            f.Combmonth.Text = "Jan"
+            f.Combmonth.Text = "Feb"
+            Assert.Equal(29, f.Combday.Items.Count)
         End Using
         File.Delete("system.ini")
         Dim failed As Exception = Nothing

@@ -68,11 +68,11 @@ namespace LogViewer
         /// Reads the calendar marks during construction, so the form waits on the FTP listing
         /// before it is shown.
         /// </summary>
-        public FormLog(string u)
+        public FormLog(string codUtente)
         {
             InitializeComponent();
             this.WindowState = System.Windows.Forms.FormWindowState.Maximized;
-            user = u;
+            user = codUtente;
             CaricaGiorniConLog();
         }
 
@@ -101,16 +101,16 @@ namespace LogViewer
         {
             mapDayWorks = new HashSet<DayWorks>();
             if (!ConnettiServer()) return;
-            var utenti = ContenutoDirServer("/Log/");
-            foreach (string lavoro in utenti)
+            var lavori = ContenutoDirServer("/Log/");
+            foreach (string lavoro in lavori)
             {
-                var listaServer2 = ContenutoDirServer("/Log/" + lavoro);
-                foreach (string daddc in listaServer2)// VEDIAMO SE ci sono dati all interno 
+                var cartelle = ContenutoDirServer("/Log/" + lavoro);
+                foreach (string cartella in cartelle)// VEDIAMO SE ci sono dati all interno 
                 {
 
                     // Folder names shorter than eight characters throw ArgumentOutOfRangeException
                     // here.
-                    string day = daddc.Substring(0, 8);//ANNO MESE GIORNO
+                    string day = cartella.Substring(0, 8);//ANNO MESE GIORNO
                     bool go = false;
                     foreach (DayWorks pair in mapDayWorks)
                     {
@@ -199,8 +199,8 @@ namespace LogViewer
 
             try
             {
-                var file = client.DownloadFile(localPath, "/logserver.example/users/" + user + remotePath, FtpLocalExists.Overwrite);
-                return !file.Equals(FtpStatus.Failed);
+                var stato = client.DownloadFile(localPath, "/logserver.example/users/" + user + remotePath, FtpLocalExists.Overwrite);
+                return !stato.Equals(FtpStatus.Failed);
             }
             catch (Exception)
             {
@@ -229,14 +229,14 @@ namespace LogViewer
                 return false;
             }
             var listaDirLog = ContenutoDirServer("/Log/" + lavoro);
-            foreach (string daddc in listaDirLog)// VEDIAMO SE ci sono dati all interno 
+            foreach (string cartella in listaDirLog)// VEDIAMO SE ci sono dati all interno 
             {
                 var log = new Log();
                 // Folder names must be exactly yyyyMMddHHmm; any other name throws a
                 // FormatException that this method does not catch.
-                log.timestamp = DateTime.ParseExact(daddc, "yyyyMMddHHmm", null);
-                if (!ScaricaFileDaServer("Tmp/Log/" + lavoro + "/" + daddc + "/position.json", "/Log/" + lavoro + "/" + daddc + "/Blocco 1/position.json")) continue;
-                using (StreamReader r = new StreamReader("Tmp/Log/" + lavoro + "/" + daddc + "/position.json"))
+                log.timestamp = DateTime.ParseExact(cartella, "yyyyMMddHHmm", null);
+                if (!ScaricaFileDaServer("Tmp/Log/" + lavoro + "/" + cartella + "/position.json", "/Log/" + lavoro + "/" + cartella + "/Blocco 1/position.json")) continue;
+                using (StreamReader r = new StreamReader("Tmp/Log/" + lavoro + "/" + cartella + "/position.json"))
                 {
                     string json = r.ReadToEnd();
                     Position position = JsonConvert.DeserializeObject<Position>(json);
@@ -249,12 +249,11 @@ namespace LogViewer
                 // division.
                 xuiCircleProgressBar1.Percentage = (++counter * 100) / (listaDirLog.Count * 2);
                 xuiCircleProgressBar1.Refresh();
-                if (!ScaricaFileDaServer("Tmp/Log/" + lavoro + "/" + daddc + "/extra.json", "/Log/" + lavoro + "/" + daddc + "/Blocco 3/extra.json")) continue;
-                using (StreamReader r = new StreamReader("Tmp/Log/" + lavoro + "/" + daddc + "/extra.json"))
+                if (!ScaricaFileDaServer("Tmp/Log/" + lavoro + "/" + cartella + "/extra.json", "/Log/" + lavoro + "/" + cartella + "/Blocco 3/extra.json")) continue;
+                using (StreamReader r = new StreamReader("Tmp/Log/" + lavoro + "/" + cartella + "/extra.json"))
                 {
                     string json = r.ReadToEnd();
-                    Extra extra = JsonConvert.DeserializeObject<Extra>(json);
-                    log.extra = extra;
+                    log.extra = JsonConvert.DeserializeObject<Extra>(json);
                 }
                 xuiCircleProgressBar1.Percentage = (++counter * 100) / (listaDirLog.Count * 2);
                 xuiCircleProgressBar1.Refresh();

@@ -1,21 +1,11 @@
 /*
- * The other part of Log: ToExcelHeader names a record's own columns, and ToLogsDict fills the
+ * The export part of Log: ToExcelHeader names a record's own columns, and ToLogsDict fills the
  * shared key set in FormLog.LogsDict with the shared job name, so every row has a cell for each
  * shared column; each non-null Extra array adds one column per element, named with its prefix and
- * a 1-based index. Also a few small data holders, a month calendar drawn without visual styles,
- * and the program entry point.
+ * a 1-based index.
  */
-using System;
 using System.Collections.Generic;
 using System.Linq;
-using System.Windows.Forms;
-using System.Windows.Forms.DataVisualization.Charting;
-using FluentFTP;
-using Newtonsoft.Json;
-using LogViewer.Properties;
-using OfficeOpenXml;
-using XanderUI;
-using Newtonsoft.Json.Linq;
 
 namespace LogViewer
 {
@@ -47,9 +37,7 @@ namespace LogViewer
             if (extra.piante != null) for (int i = 1; i <= extra.piante.Length; i++) header.Add("piante" + i);
             if (extra.litri != null) for (int i = 1; i <= extra.litri.Length; i++) header.Add("litri" + i);
 
-            string[] headerRow = header.ToArray();
-
-            return headerRow;
+            return header.ToArray();
         }
 
         /// <summary>
@@ -83,71 +71,6 @@ namespace LogViewer
 
 
             return dict;
-        }
-    }
-
-    public class Position
-    {
-        public double lat;
-        public double lon;
-    }
-
-    public class Info
-    {
-        public string ID;
-        public string codUtente;
-        public string password;
-        public string nomeMacchina;
-        public string utente;
-        public string ipLoc;
-        public string ipBox;
-        public string ipBox2;
-        public int timeout;
-    }
-    public class MyMonthCalendar : MonthCalendar
-    {
-        [System.Runtime.InteropServices.DllImport("uxtheme.dll", ExactSpelling = true, CharSet = System.Runtime.InteropServices.CharSet.Unicode)]
-        private static extern int SetWindowTheme(IntPtr hwnd,
-            string pszSubAppName,
-            string pszSubIdList);
-
-        /// <summary>
-        /// Passing empty strings to SetWindowTheme turns off visual-style theming for this control,
-        /// so the calendar draws in the classic style. It runs once the handle exists and before
-        /// the base handler.
-        /// </summary>
-        protected override void OnHandleCreated(EventArgs e)
-        {
-            SetWindowTheme(this.Handle, string.Empty, string.Empty);
-            base.OnHandleCreated(e);
-        }
-    }
-
-    static class Program
-    {
-        /// <summary>
-        /// The main entry point for the application.
-        /// </summary>
-        [STAThread]
-        static void Main(string[] args)
-        {
-            // Exactly one argument, the log file path, is accepted; any other count shows the
-            // message and exits without opening a window.
-            if (args.Length != 1)
-            {
-                MessageBox.Show("Errore: numero di parametri non corretto");
-            }
-            else
-            {
-                string file = args[0];
-
-                Application.EnableVisualStyles();
-                // Must run before the first window is created; otherwise the framework throws
-                // InvalidOperationException.
-                Application.SetCompatibleTextRenderingDefault(false);
-                // An empty path ends the program silently, with no message and no form.
-                if (file != "") Application.Run(new FormLog(file));
-            }
         }
     }
 }

@@ -36,23 +36,23 @@ namespace LogViewer
 				{
 					// Each record starts with a 16-byte header: a packed ID word, the record size,
 					// then a FILETIME timestamp.
-					int hdrNull = reader.ReadInt32();
+					int packedId = reader.ReadInt32();
 					int size = reader.ReadInt32();
 					DateTime dt = DateTime.FromFileTime(reader.ReadInt64());
 
 					// The packed word holds the record class in the top byte, the subsystem in the
 					// next byte and the record ID in the low 16 bits. For example, 0x00020000
 					// gives class 0, subsystem 2, ID 0.
-					rt = format.GetRecordType(hdrNull);
+					rt = format.GetRecordType(packedId);
 					if(rt == null)
 					{
 						// this is okay. we just won't know anything but rec name, 
 						// rec class, ss type, timestamp
 						addGenericRecordInfo(
 							log, "Unknown", 
-							LogFormat.ToRC((int)((hdrNull & 0xFF000000) >> 24)),
-							LogFormat.ToSS((hdrNull & 0x00FF0000) >> 16), 
-							hdrNull & 0x0000FFFF, 
+							LogFormat.ToRC((int)((packedId & 0xFF000000) >> 24)),
+							LogFormat.ToSS((packedId & 0x00FF0000) >> 16), 
+							packedId & 0x0000FFFF, 
 							dt);
 
 						// The size is taken to count 8 of the header bytes, so size - 8 skips the
@@ -189,10 +189,10 @@ namespace LogViewer
 					ip = (System.Net.IPEndPoint)ipep.Create(sa);
 				}
 
-				Hashtable data2 = new Hashtable();
-				data2["Address"] = ip.Address;
-				data2["Port"] = ip.Port;
-				retVal = new ObjectInstance(kIPAddressElements, ip.GetType().FullName, ip.ToString(), data2);
+				Hashtable datum = new Hashtable();
+				datum["Address"] = ip.Address;
+				datum["Port"] = ip.Port;
+				retVal = new ObjectInstance(kIPAddressElements, ip.GetType().FullName, ip.ToString(), datum);
 			}
 			else
 			{

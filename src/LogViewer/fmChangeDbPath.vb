@@ -12,9 +12,9 @@ Public Class fmChangeDbPath
     End Sub
 
     Private Sub fmChangeDbPath_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        lblCurrentDbPath.Text = Reg_Get_Value("SOFTWARE", REGKEY_APPNAME, "DATABASEPATH", "None")
+        lblCurrentDbPath.Text = Reg_Get_Value(REGKEY_REGISTRYPATH, REGKEY_APPNAME, REGKEY_DATABASEPATH, "None")
         txtChangeDbPath.Text = lblCurrentDbPath.Text
-        txtChangeDbPort.Text = Reg_Get_Value("SOFTWARE", REGKEY_APPNAME, "DATABASEPORT", "")
+        txtChangeDbPort.Text = Reg_Get_Value(REGKEY_REGISTRYPATH, REGKEY_APPNAME, REGKEY_DATABASEPORT, "")
         txtChangeDbPath.Focus()
         txtChangeDbPath.SelectAll()
 
@@ -30,8 +30,8 @@ Public Class fmChangeDbPath
             MessageBox.Show("경로를 입력하세요.", "필수입력오류", MessageBoxButtons.OK)
             Exit Sub
         End If
-        Call Reg_Set_Value("SOFTWARE", REGKEY_APPNAME, "DATABASEPATH", Trim(txtChangeDbPath.Text))
-        Call Reg_Set_Value("SOFTWARE", REGKEY_APPNAME, "DATABASEPORT", Trim(txtChangeDbPort.Text))
+        Call Reg_Set_Value(REGKEY_REGISTRYPATH, REGKEY_APPNAME, REGKEY_DATABASEPATH, Trim(txtChangeDbPath.Text))
+        Call Reg_Set_Value(REGKEY_REGISTRYPATH, REGKEY_APPNAME, REGKEY_DATABASEPORT, Trim(txtChangeDbPort.Text))
         Me.Close()
     End Sub
 

@@ -112,10 +112,10 @@ Public Class fmMain
     Public Function GetDbPathString() As String
         ' An empty port gives just the server name. Otherwise the result is "server,port", the
         ' host,port form SqlClient accepts. 49512 is used when no port is stored.
-        If Reg_Get_Value("SOFTWARE", REGKEY_APPNAME, "DATABASEPORT", "49512") = "" Then
-            Return Reg_Get_Value("SOFTWARE", REGKEY_APPNAME, "DATABASEPATH", "Localhost")
+        If Reg_Get_Value(REGKEY_REGISTRYPATH, REGKEY_APPNAME, REGKEY_DATABASEPORT, "49512") = "" Then
+            Return Reg_Get_Value(REGKEY_REGISTRYPATH, REGKEY_APPNAME, REGKEY_DATABASEPATH, "Localhost")
         Else
-            Return Reg_Get_Value("SOFTWARE", REGKEY_APPNAME, "DATABASEPATH", "Localhost") & "," & Reg_Get_Value("SOFTWARE", REGKEY_APPNAME, "DATABASEPORT", "49512")
+            Return Reg_Get_Value(REGKEY_REGISTRYPATH, REGKEY_APPNAME, REGKEY_DATABASEPATH, "Localhost") & "," & Reg_Get_Value(REGKEY_REGISTRYPATH, REGKEY_APPNAME, REGKEY_DATABASEPORT, "49512")
         End If
     End Function
     '-----------------------------------------------------------------------
@@ -170,9 +170,6 @@ Public Class fmMain
     '-----------------------------------------------------------------------
     Private Function MakeSqlSelect() As String
         Dim strTemp As String = ""
-        Dim SB As String = ""
-        Dim SQL_SELECT As String = ""
-        strTemp += ""
         strTemp += "SELECT                              " & vbCrLf
         strTemp += "    H.EMP_ID      AS 사원ID    ,    " & vbCrLf
         strTemp += "    E.EMP_NAME    AS 사원명    ,    " & vbCrLf
@@ -185,23 +182,18 @@ Public Class fmMain
         strTemp += "    TBL_EMP_HIS AS H    LEFT JOIN   " & vbCrLf
         strTemp += "    TBL_EMP     AS E                " & vbCrLf
         strTemp += "    ON H.EMP_ID = E.EMP_ID          " & vbCrLf
-        SQL_SELECT = strTemp
-        Return SQL_SELECT
+        Return strTemp
     End Function
     '---------------------------------------------------------
     Private Function MakeSqlWhere() As String
         Dim strTemp As String = ""
-        Dim SB As String = ""
-        Dim SQL_WHERE As String = ""
-        strTemp += ""
         strTemp += "(                                                            " & vbCrLf
         strTemp += "H.JOB_DT >= @StartDate        " & vbCrLf
         strTemp += " AND                                                         " & vbCrLf
         strTemp += "H.JOB_DT < @EndDate" & vbCrLf
         strTemp += " )                                                           " & vbCrLf
         strTemp += "ORDER BY JOB_DT                                              " & vbCrLf
-        SQL_WHERE = strTemp
-        Return SQL_WHERE
+        Return strTemp
     End Function
 
     Private Sub lnkSvrconfig_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkSvrconfig.LinkClicked

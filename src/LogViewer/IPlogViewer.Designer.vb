@@ -1,4 +1,4 @@
-Namespace logViewer
+Namespace LogViewer
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class IPlogViewer
     Inherits System.Windows.Forms.Form

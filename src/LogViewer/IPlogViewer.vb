@@ -1,6 +1,6 @@
 Imports System.IO
 
-Namespace logViewer
+Namespace LogViewer
 Public Class IPlogViewer
     Private Sub Bfinish_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bfinish.Click
         Me.Close()
@@ -209,9 +209,7 @@ Public Class IPlogViewer
     End Sub
 
     Public Function time(ByRef temp As String) As String()
-        Dim temp_s2() As String
-        temp_s2 = temp.Split(":")
-        time = temp_s2
+        time = temp.Split(":")
     End Function
 
     Private Sub Combyear_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Combyear.KeyPress
